@@ -202,6 +202,7 @@ Partial Class RD_RadiologyMaster
                     sb.AppendLine("<li><a href='" + url + "'  id='" & row("MenuId") & "' data-index='" & MenuId & "'>" & Mid(row("MenuName").ToString, 1, 38) & "</a></li>")
                     MenuId = MenuId + 1
                 Next
+                sb.AppendLine("</ul>")
                 DivTopMenu.InnerHtml = sb.ToString
             End If
         Catch ex As Exception
@@ -270,13 +271,14 @@ Partial Class RD_RadiologyMaster
 
             If prevMenuGroupId > 0 Then
                 sb.AppendLine("</article>")
+                sb.AppendLine("</div>")
             End If
 
             ' A user with no menu rows gets a message instead of a menu.
             If dtMenu.Rows.Count > 0 Then
                 menuContainer.InnerHtml = sb.ToString
             Else
-                menuContainer.InnerHtml = "<div style='margin-top:10px;padding-left:10px;font-size:12px;'>There is no menu available for you. You have no rights !<div>"
+                menuContainer.InnerHtml = "<div style='margin-top:10px;padding-left:10px;font-size:12px;'>There is no menu available for you. You have no rights !</div>"
             End If
             ' The list is assigned even when empty, so the toolbar gets no buttons in that case.
             Me.ToolBar1.ToolButtonList = lToolBarButtonList
