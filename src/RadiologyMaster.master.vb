@@ -21,7 +21,7 @@ Partial Class RD_RadiologyMaster
             If Not IsPostBack Then
                 Dim radioOutletCode As String = _radioBLL.GetRadiooutlet(Session("HoCode"))
 
-                If IsDBNull(radioOutletCode) Then
+                If String.IsNullOrEmpty(radioOutletCode) Then
                     ' The throw skips the rest of the first-load setup. The Catch below then logs
                     ' it and adds its own error script as well.
                     _genFn.RunScript(Me, "ShowError('Warning','Radiology Default OutLet Not Found ');", True)
@@ -209,6 +209,7 @@ Partial Class RD_RadiologyMaster
             Dim _genFn As New GenFunction
             _genFn.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name _
                                   & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            RunScript("ShowError('Error','Failed to Load Top Menu.');")
         End Try
     End Sub
     Private Sub LoadMenu()

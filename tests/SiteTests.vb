@@ -109,10 +109,20 @@ Public Class SiteTests
         Dim logFile As String = Path.Combine(SrcDir, "App_Data", "ErrorLog.txt")
         Dim logged As Long = If(File.Exists(logFile), New FileInfo(logFile).Length, 0)
         Dim page As String = OpenPage()
+        Assert.Contains("ShowError('Warning','Radiology Default OutLet Not Found ');", page)
         Assert.Contains("ShowError('Error','Failed to Load page.');", page)
         Assert.Contains("if (''.length > 0) {", page)
         Dim added As String = File.ReadAllText(logFile).Substring(logged)
-        Assert.Matches("^\d{4}-\d\d-\d\d \d\d:\d\d:\d\d Method : Page_Load , Exception: .*Exception Path : /Radiology/Default.aspx \| System\.", added)
+        Assert.Matches("^\d{4}-\d\d-\d\d \d\d:\d\d:\d\d Method : Page_Load , Exception: Radiology Outlet not Set Exception Path : /Radiology/Default.aspx \| System\.", added)
+    End Sub
+
+    <Fact>
+    Public Sub TopMenuSettingsLookupFailure_IsShownAndTheRestOfThePageLoads()
+        Scenario("DROP TABLE radiology_parameter")
+        Dim page As String = OpenPage()
+        Assert.Contains("ShowError('Error','Failed to Load Top Menu.');", page)
+        Assert.DoesNotContain("Result Entry", page)
+        Assert.Contains("class='SMenu '>Patient Registration</div>", page)
     End Sub
 
     <Fact>
@@ -162,7 +172,7 @@ Public Class SiteTests
             driver.Navigate().GoToUrl(SignInUrl & "&UserCode=U01&UserRealName=Desk")
             Dim errorBox As IWebElement = driver.FindElement(By.Id("divErrorMessage"))
             Assert.True(errorBox.Displayed)
-            Assert.Equal("Error" & vbLf & "Failed to Load page.", errorBox.Text)
+            Assert.Equal("Warning" & vbLf & "Radiology Default OutLet Not Found", errorBox.Text)
 
             Scenario("")
             driver.Navigate().Refresh()
