@@ -71,7 +71,7 @@ Partial Class RD_RadiologyMaster
         Dim DoctorDto As New DoctorDto
         Dim objHospitalBll As New HospitalBLL
         Dim objHospitalDto As New HospitalDto
-        Dim objMBll As New MultiHospitalBLL
+        Dim objMultiHospitalBll As New MultiHospitalBLL
         Dim objSpeBll As New Cylaza.Mediware.CAS.Domain.SpecialityBLL
         Dim objSpecialityDto As New Cylaza.Mediware.CAS.Core.SpecialityDto
 
@@ -114,33 +114,33 @@ Partial Class RD_RadiologyMaster
         Else
             objCriteria.Clear()
             objCriteria.Add("MH_Code", "=", Session("HoCode").ToString(), "")
-            Dim dt3 As DataTable = objMBll.RetrieveAsDt(objCriteria)
-            If Not IsNothing(dt3) Then
-                If dt3.Rows.Count > 0 Then
-                    lblHospital.InnerText = dt3.Rows(0).Item("MultiHospitalName")
+            Dim dtMultiHospital As DataTable = objMultiHospitalBll.RetrieveAsDt(objCriteria)
+            If Not IsNothing(dtMultiHospital) Then
+                If dtMultiHospital.Rows.Count > 0 Then
+                    lblHospital.InnerText = dtMultiHospital.Rows(0).Item("MultiHospitalName")
                     Dim address = ""
-                    If Not IsDBNull(dt3.Rows(0).Item("MultiAddress1")) Then
-                        address = dt3.Rows(0).Item("MultiAddress1")
+                    If Not IsDBNull(dtMultiHospital.Rows(0).Item("MultiAddress1")) Then
+                        address = dtMultiHospital.Rows(0).Item("MultiAddress1")
                     End If
-                    If Not IsDBNull(dt3.Rows(0).Item("MultiAddress2")) Then
+                    If Not IsDBNull(dtMultiHospital.Rows(0).Item("MultiAddress2")) Then
                         If address.Length > 0 Then
-                            address = address + ", " & dt3.Rows(0).Item("MultiAddress2")
+                            address = address + ", " & dtMultiHospital.Rows(0).Item("MultiAddress2")
                         Else
-                            address = dt3.Rows(0).Item("MultiAddress2")
+                            address = dtMultiHospital.Rows(0).Item("MultiAddress2")
                         End If
                     End If
-                    If Not IsDBNull(dt3.Rows(0).Item("MultiAddress3")) Then
+                    If Not IsDBNull(dtMultiHospital.Rows(0).Item("MultiAddress3")) Then
                         If address.Length > 0 Then
-                            address = address + ", " & dt3.Rows(0).Item("MultiAddress3")
+                            address = address + ", " & dtMultiHospital.Rows(0).Item("MultiAddress3")
                         Else
-                            address = dt3.Rows(0).Item("MultiAddress3")
+                            address = dtMultiHospital.Rows(0).Item("MultiAddress3")
                         End If
                     End If
-                    If Not IsDBNull(dt3.Rows(0).Item("MultiAddress4")) Then
+                    If Not IsDBNull(dtMultiHospital.Rows(0).Item("MultiAddress4")) Then
                         If address.Length > 0 Then
-                            address = address + ", " & dt3.Rows(0).Item("MultiAddress4")
+                            address = address + ", " & dtMultiHospital.Rows(0).Item("MultiAddress4")
                         Else
-                            address = dt3.Rows(0).Item("MultiAddress4")
+                            address = dtMultiHospital.Rows(0).Item("MultiAddress4")
                         End If
                     End If
                     ' Trailing commas are removed after trimming spaces, for example "Ward 4,
@@ -150,32 +150,32 @@ Partial Class RD_RadiologyMaster
                 End If
             End If
         End If
-        Dim objMen As New Cylaza.Mediware.CAS.Domain.MenuBLL
-        Dim dtm As New DataTable
+        Dim objMenuBll As New Cylaza.Mediware.CAS.Domain.MenuBLL
+        Dim dtModule As New DataTable
         ' The title is set only when a module row exists with a non-null name.
-        dtm = objMen.GetModuleName("RD")
-        If dtm.Rows.Count >= 1 Then
-            If Not IsDBNull(dtm.Rows(0).Item("MODL_NAME")) Then
-                lblModuleTitle.InnerText = dtm.Rows(0).Item("MODL_NAME")
+        dtModule = objMenuBll.GetModuleName("RD")
+        If dtModule.Rows.Count >= 1 Then
+            If Not IsDBNull(dtModule.Rows(0).Item("MODL_NAME")) Then
+                lblModuleTitle.InnerText = dtModule.Rows(0).Item("MODL_NAME")
             End If
         End If
     End Sub
     Private Sub LoadTopMenu()
-        Dim objMenuDao As New MenuBLL
+        Dim objMenuBll As New MenuBLL
         Dim dtMenu As New DataTable
         Dim sb As New StringBuilder
         Dim url As String = ""
 
         Try
 
-            dtMenu = objMenuDao.GetUserMenuData(Session("HoCode"), Session("UserCode"), Session("UserName"), "RD", "E", "TM")
+            dtMenu = objMenuBll.GetUserMenuData(Session("HoCode"), Session("UserCode"), Session("UserName"), "RD", "E", "TM")
             Dim CommonParameter As New RadiologyParameterDTO
             CommonParameter = New Cylaza.Mediware.CAS.Domain.RadiologyBLL().GetRadiologyParaMeterSettings(Session("HoCode"), Session("OutletCode"))
-            Dim MenuId As Integer
+            Dim menuIndex As Integer
 
             If dtMenu.Rows.Count > 0 Then
                 sb.AppendLine("<ul>")
-                MenuId = 0
+                menuIndex = 0
                 For Each row As DataRow In dtMenu.Select
                     url = row("MenuUrl")
                     ' The separator depends on whether the URL already has a query string, for
@@ -199,8 +199,8 @@ Partial Class RD_RadiologyMaster
 
                     ' data-index counts only the items emitted, so it stays 0, 1, 2… even when an
                     ' item is skipped. Names are cut to 38 characters.
-                    sb.AppendLine("<li><a href='" + url + "'  id='" & row("MenuId") & "' data-index='" & MenuId & "'>" & Mid(row("MenuName").ToString, 1, 38) & "</a></li>")
-                    MenuId = MenuId + 1
+                    sb.AppendLine("<li><a href='" + url + "'  id='" & row("MenuId") & "' data-index='" & menuIndex & "'>" & Mid(row("MenuName").ToString, 1, 38) & "</a></li>")
+                    menuIndex = menuIndex + 1
                 Next
                 sb.AppendLine("</ul>")
                 DivTopMenu.InnerHtml = sb.ToString
@@ -213,14 +213,14 @@ Partial Class RD_RadiologyMaster
         End Try
     End Sub
     Private Sub LoadMenu()
-        Dim objMenuDao As New MenuBLL
+        Dim objMenuBll As New MenuBLL
         Dim dtMenu As New DataTable
         Dim prevMenuGroupId As Integer
         Dim sb As New StringBuilder
         Dim url As String = ""
         Dim lToolBarButtonList As New List(Of ToolBarButton)
         Try
-            dtMenu = objMenuDao.GetUserMenuData(Session("HoCode"), Session("UserCode"), Session("UserName"), "RD", "E", "MM")
+            dtMenu = objMenuBll.GetUserMenuData(Session("HoCode"), Session("UserCode"), Session("UserName"), "RD", "E", "MM")
             If dtMenu.Rows.Count > 0 Then
                 sb.AppendLine("<div class='MenuToolDiv'>")
                 sb.AppendLine("<img src='../img/CommonMenuSeletorWhite.png' style='vertical-align: middle; height: 20px;padding: 5px;'> Menu")
