@@ -67,13 +67,9 @@ Partial Class RD_RadiologyMaster
 
     End Sub
     Private Sub FillHospitalInfo()
-        Dim objDoctorBll As New DoctorBLL
-        Dim DoctorDto As New DoctorDto
         Dim objHospitalBll As New HospitalBLL
         Dim objHospitalDto As New HospitalDto
         Dim objMultiHospitalBll As New MultiHospitalBLL
-        Dim objSpeBll As New Cylaza.Mediware.CAS.Domain.SpecialityBLL
-        Dim objSpecialityDto As New Cylaza.Mediware.CAS.Core.SpecialityDto
 
         Dim objCriteria As New Cylaza.Mediware.CAS.Core.Criteria
         ' Only the first hospital row is used. An empty result throws here.
@@ -206,7 +202,6 @@ Partial Class RD_RadiologyMaster
                 DivTopMenu.InnerHtml = sb.ToString
             End If
         Catch ex As Exception
-            Dim _genFn As New GenFunction
             _genFn.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name _
                                   & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
             RunScript("ShowError('Error','Failed to Load Top Menu.');")
@@ -284,7 +279,6 @@ Partial Class RD_RadiologyMaster
             ' The list is assigned even when empty, so the toolbar gets no buttons in that case.
             Me.ToolBar1.ToolButtonList = lToolBarButtonList
         Catch ex As Exception
-            Dim _genFn As New GenFunction
             _genFn.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name _
                             & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
             RunScript("ShowError('Error','Failed to Load Menu.');")

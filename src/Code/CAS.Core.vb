@@ -53,12 +53,4 @@ Namespace Cylaza.Mediware.CAS.Core
         Public Property orderAcceptenceRequResultEntry As String
     End Class
 
-    ''' <summary>The master page only creates it.</summary>
-    Public Class DoctorDto
-    End Class
-
-    ''' <summary>The master page only creates it.</summary>
-    Public Class SpecialityDto
-    End Class
-
 End Namespace

@@ -95,12 +95,4 @@ Namespace Cylaza.Mediware.CAS.Domain
         End Function
     End Class
 
-    ''' <summary>The master page only creates it.</summary>
-    Public Class DoctorBLL
-    End Class
-
-    ''' <summary>The master page only creates it.</summary>
-    Public Class SpecialityBLL
-    End Class
-
 End Namespace
